@@ -163,12 +163,12 @@ Class Form1
     If My.Computer.FileSystem.DirectoryExists(newSaves) Then
       My.Computer.FileSystem.RenameDirectory(newSaves, "Saves")
     Else
-      MkDir(newSaves)
+      MkDir(saves)
     End If
     If My.Computer.FileSystem.DirectoryExists(newData) Then
       My.Computer.FileSystem.RenameDirectory(newData, "Data")
     Else
-      MkDir(newData)
+      MkDir(data)
     End If
 
     ' Saved before launching because the process ends right after.
