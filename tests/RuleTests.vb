@@ -46,7 +46,7 @@ Public Class RuleTests
   End Sub
 
   <Fact>
-  Sub PlayRunsThePickedProgramOrSaysItIsGone()
+  Sub PlayRunsThePickedProgramOrSaysItIsGoneAndMakesMissingFolders()
     Dim home = NewAppData()
     WriteGameFile(home, "mafia2profiles.cfg", "en", "u", StubPath("Mafia2.exe"))
     Dim child = Launch(home)
@@ -55,21 +55,13 @@ Public Class RuleTests
     WaitFor(Function() File.Exists(Path.Combine(home, "stubs.log")), "the game's stand-in")
     Assert.Equal({"game started"}, File.ReadAllLines(Path.Combine(home, "stubs.log")))
 
+    ' Now the program is gone, and the picked profile has no folders of its own: new active ones are made.
     WriteGameFile(home, "mafia2profiles.cfg", "en", "u", Path.Combine(home, "gone.exe"))
-    child = Launch(home)
-    Click(child.Id, "Play")
-    Reply(child.Id, "Error!", "key Return")
-    AssertEnds(child)
-  End Sub
-
-  <Fact>
-  Sub PlayMakesNewActiveFoldersForAProfileWithoutThem()
-    Dim home = NewAppData()
-    WriteGameFile(home, "mafia2profiles.cfg", "en", "s", "")
     WriteGameFile(home, "mafia2profiles.dat", "0", "Vito")
-    Dim child = Launch(home)
+    child = Launch(home)
     Reply(child.Id, "Mafia2 Profiles", "key Down")
     Click(child.Id, "Play")
+    Reply(child.Id, "Error!", "key Return")
     AssertEnds(child)
     Assert.True(Directory.Exists(GameDir(home, "Saves")) And Directory.Exists(GameDir(home, "Data")))
     Assert.False(Directory.Exists(GameDir(home, "Saves_1")))
