@@ -38,7 +38,7 @@ Public Class JobTests
     Dim appData = NewAppData()
     Dim game = StubPath("Mafia2.exe")
     Using form = Open(appData)
-      Answer("Open", AddressOf form.mnuMyRun.PerformClick, "type " & game, "key Return")
+      Answer("Open", AddressOf form.mnuMyRun.PerformClick, "type """ & game & """", "key Return")
       Assert.True(form.mnuMyRun.Checked And Not form.mnuSteamRun.Checked)
       Assert.Equal({"en", "u", game}, ReadGameFile(appData, "mafia2profiles.cfg"))
 
