@@ -1,7 +1,7 @@
 ' Stand-in for a part of Windows Forms that Mono lacks: Mono's ToolStripSystemRenderer draws no
 ' check marks, so the Options menu would not show the chosen language and run mode. This draws them.
 Partial Class Form1
-  Private Sub mnuConfig_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mnuConfig.Opening
+  Private Sub UseRendererWithChecks(sender As Object, e As System.EventArgs) Handles MyBase.Load
     mnuConfig.Renderer = New SystemRendererWithChecks()
   End Sub
 
