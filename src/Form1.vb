@@ -235,7 +235,7 @@ Class Form1
     lastProfileId = CInt(Int(Val(Trim(name))))
 
     While Not EOF(1)
-      Input(1, name)
+      name = LineInput(1)
       ' Blank lines are skipped so they do not shift the indexes that name the folders.
       If Trim(name) = "" Then
         Continue While
@@ -311,7 +311,7 @@ Class Form1
         useSteam = True
       End If
       If Not EOF(1) Then
-        Input(1, configRunString)
+        configRunString = LineInput(1)
         configRunString = Trim(configRunString)
       End If
       ' File number 1 must be closed here, because the PerformClick calls below run configSave,

@@ -3,9 +3,9 @@ Public Class RuleTests
   <Fact>
   Sub LaterStartListsSavedProfilesAndFallsBackToDefault()
     Dim appData = NewAppData()
-    WriteGameFile(appData, "mafia2profiles.dat", "2", "Vito", "", "Joe")
+    WriteGameFile(appData, "mafia2profiles.dat", "2", "Vito", "", "Joe, Jr.")
     Using form = Open(appData)
-      Assert.Equal({"Default", "Vito", "Joe"}, form.ProfilesList.Items.Cast(Of String)())
+      Assert.Equal({"Default", "Vito", "Joe, Jr."}, form.ProfilesList.Items.Cast(Of String)())
       Assert.Equal(2, form.ProfilesList.SelectedIndex)
     End Using
     WriteGameFile(appData, "mafia2profiles.dat", "3", "Vito", "Joe")
