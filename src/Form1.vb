@@ -144,9 +144,6 @@ Class Form1
     ' would be named "Saves_ 2".
     index = Trim(Str(lastProfileId))
 
-    newSaves = saves & "_" & index
-    newData = data & "_" & index
-
     ' The active folders must be renamed away before the selected ones are renamed in, or the
     ' target names "Saves" and "Data" would still be taken.
     My.Computer.FileSystem.RenameDirectory(saves, "Saves_" & index)
