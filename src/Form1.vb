@@ -205,13 +205,10 @@ Class Form1
   ''' is the built-in default entry and is never written.
   ''' </summary>
   Private Sub ProfilesList_Save()
-    Dim last As String
     Dim i As Integer
 
-    last = Str(lastProfileId)
-
     FileOpen(1, path & "\mafia2profiles.dat", OpenMode.Output)
-    PrintLine(1, Trim(last))
+    PrintLine(1, Trim(Str(lastProfileId)))
     For i = 1 To ProfilesList.Items.Count - 1 Step 1
       PrintLine(1, ProfilesList.Items.Item(i).ToString())
     Next
