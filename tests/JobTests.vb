@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>One test for each job in the jobs list, through Form1 as the program joins it.</summary>
+''' <summary>One test for each thing the launcher does, through Form1 as the program runs it.</summary>
 Public Class JobTests
   <Fact>
   Sub FirstStartWritesFilesInTheSystemLanguage()
