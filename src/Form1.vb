@@ -305,8 +305,7 @@ Class Form1
         useSteam = True
       End If
       If Not EOF(1) Then
-        configRunString = LineInput(1)
-        configRunString = Trim(configRunString)
+        configRunString = Trim(LineInput(1))
       End If
       ' File number 1 must be closed here, because the PerformClick calls below run configSave,
       ' which opens number 1 again.
